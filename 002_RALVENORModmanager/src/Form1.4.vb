@@ -1,0 +1,604 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports ICSharpCode.SharpZipLib.Zip
+Imports System.Xml
+
+Partial Friend Class Form1
+    Inherits System.Windows.Forms.Form
+
+#Region "Variable"
+
+
+    'Variable
+
+#End Region
+
+#Region "TsCombobox"
+    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
+        'Filter nach Typ des Mods
+
+        If ToolStripComboBox1.Text = "show all" Then
+            lade_Mods(0)
+        ElseIf ToolStripComboBox1.Text = "show dazip's" Then
+            lade_Mods(1)
+        ElseIf ToolStripComboBox1.Text = "show override's" Then
+            lade_Mods(2)
+        ElseIf ToolStripComboBox1.Text = "show all installed" Then
+            lade_Mods(3)
+        ElseIf ToolStripComboBox1.Text = "show installed dazip's" Then
+            lade_Mods(4)
+        ElseIf ToolStripComboBox1.Text = "show installed override's" Then
+            lade_Mods(5)
+        ElseIf ToolStripComboBox1.Text = "show all not installed" Then
+            lade_Mods(6)
+        ElseIf ToolStripComboBox1.Text = "show not installed dazip's" Then
+            lade_Mods(7)
+        ElseIf ToolStripComboBox1.Text = "show not installed override's" Then
+            lade_Mods(8)
+        ElseIf ToolStripComboBox1.Text = "show all newer versions" Then
+            lade_Mods(9)
+        ElseIf ToolStripComboBox1.Text = "show dazip's newer versions" Then
+            lade_Mods(10)
+        ElseIf ToolStripComboBox1.Text = "show override's newer versions" Then
+            lade_Mods(11)
+        ElseIf ToolStripComboBox1.Text = "show all older versions" Then
+            lade_Mods(12)
+        ElseIf ToolStripComboBox1.Text = "show dazip's older versions" Then
+            lade_Mods(13)
+        ElseIf ToolStripComboBox1.Text = "show override's older versions" Then
+            lade_Mods(14)
+        End If
+
+    End Sub
+#End Region
+
+#Region "Override"
+
+    Private Sub ListView4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView4.SelectedIndexChanged
+        On Error Resume Next
+        Dim itemindex As Integer
+        itemindex = Me.ListView_GetItemIndex(Me.ListView4)
+        Call overridexml_auslesen(itemindex)
+    End Sub
+
+
+    Private Sub overridexml_auslesen(ByVal lv_item_Index As Integer)
+        On Error Resume Next
+        Dim Covers As String
+        Dim vItem_Index As Integer = lv_item_Index
+        Covers = mySettings & "\DAModmanager_Override.xml"
+        Dim childNode As XmlNode
+        Dim doc As New XmlDocument
+        doc.Load(Covers)
+
+        Dim configNodes As XmlNodeList = doc.SelectNodes("/OverrideList/OverrideItem")
+
+
+        Dim node As XmlNode
+        If vItem_Index > -1 Then
+            For Each node In configNodes
+                For Each childNode In node
+                    If node.Attributes.GetNamedItem("Name").Value = ListView4.Items.Item(vItem_Index).Text Then
+                        If childNode.Name = "Title" Then
+                            Dim xlweTit As String = childNode.InnerText
+                            Me.Label8.Text = xlweTit
+                        End If
+                        If childNode.Name = "Description" Then
+                            Dim xlweDes As String = childNode.InnerText
+                            Me.TextBox1.Text = xlweDes
+                        End If
+                        If childNode.Name = "URL" Then
+                            Dim xlweURL As String = childNode.InnerText
+                            Me.LinkLabel1.Text = xlweURL
+                        End If
+                        If childNode.Name = "ReleaseDate" Then
+                            Dim xlweRel As String = childNode.InnerText
+                            Me.Label10.Text = xlweRel
+                        End If
+                        If childNode.Name = "Version" Then
+                            Dim xlweVer As String = childNode.InnerText
+                            Me.Label9.Text = xlweVer
+                        End If
+                        If childNode.Name = "GameVersion" Then
+                            Dim xlweGam As String = childNode.InnerText
+                            Me.Label11.Text = xlweGam
+                        End If
+                        If childNode.Name = "Publisher" Then
+                            Dim xlwePub As String = childNode.InnerText
+                            Me.Label12.Text = xlwePub
+                        End If
+                    End If
+                Next
+            Next
+        End If
+
+    End Sub
+
+    Sub override_install(ByVal sfullPath As String)
+        On Error Resume Next
+        If prüfen_ob_override_vorhanden(sfullPath, 0) = False Then
+            Me.Cursor = Cursors.WaitCursor
+            Dim xmldokument_ziel As XmlDocument
+            Dim xmldokument_quelle As XmlDocument
+            Dim DokZiel As String = mySettings & "\DAModmanager_Override.xml"
+            Dim DokQuelle As String = myTemp & "\DAMM_unzip_folder\Manifest.xml"
+            Dim nodeImportTarget As XmlNode
+            zip_entpacken(sfullPath, myTemp & "\DAMM_unzip_folder")
+
+            CopyTreeWithFiles(myTemp & "\DAMM_unzip_folder\BioWare", MyDocuments & "\BioWare")
+            xmldokument_ziel = New XmlDocument()
+            xmldokument_ziel.Load(DokZiel)
+            xmldokument_quelle = New XmlDocument()
+            xmldokument_quelle.Load(DokQuelle)
+            nodeImportTarget = xmldokument_ziel.ImportNode(xmldokument_quelle.DocumentElement.FirstChild, True)
+            xmldokument_ziel.DocumentElement.AppendChild(nodeImportTarget)
+            xmldokument_ziel.Save(DokZiel)
+
+            Directory.Delete(myTemp & "\DAMM_unzip_folder", True)
+            Call overrideXML_einlesen()
+            'compatibilitycheck
+            If Options.automatic_compatibility_check = "Yes" Then
+                Dim devide As Integer = ListView4.Items.Count - 1
+                override_comp_check.CheckForCompatibility(devide)
+            End If
+            Me.LV_SelectFocus(Me.ListView4, ListView4.Items.Count, True)
+            Me.Cursor = Cursors.Default
+        Else
+            MsgBox("Override is already installed", MsgBoxStyle.Information)
+        End If
+    End Sub
+
+    Private Sub zip_entpacken(ByVal zipPfad As String, ByVal zielOrdner As String)
+        Dim basis As String = Path.GetFullPath(zielOrdner).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
+        Using zf As New ZipFile(zipPfad)
+            For Each entry As ZipEntry In zf
+                Dim ziel As String = Path.GetFullPath(Path.Combine(basis, entry.Name))
+                If Not ziel.StartsWith(basis, StringComparison.OrdinalIgnoreCase) Then
+                    Continue For
+                End If
+                If entry.IsDirectory Then
+                    Directory.CreateDirectory(ziel)
+                ElseIf entry.IsFile Then
+                    Directory.CreateDirectory(Path.GetDirectoryName(ziel))
+                    Using eingabe As Stream = zf.GetInputStream(entry)
+                        Using ausgabe As FileStream = File.Create(ziel)
+                            eingabe.CopyTo(ausgabe)
+                        End Using
+                    End Using
+                End If
+            Next
+        End Using
+    End Sub
+
+    Public Sub overrideXML_einlesen()
+
+        Dim DokumentOverride As String = mySettings & "\DAModmanager_Override.xml"
+        Dim docOverride As New XmlDocument
+
+        Try
+            docOverride.Load(DokumentOverride)
+
+            ItemChecked_aktiv = False
+
+            Me.ListView4.BeginUpdate()
+            Me.ListView4.Items.Clear()
+            For Each Override_Item In docOverride.DocumentElement.ChildNodes
+                Dim OverrideItem As New ListViewItem
+                OverrideItem.Text = Override_Item.FirstChild.InnerText
+                OverrideItem.ImageIndex = 5
+
+                Me.ListView4.Items.Add(OverrideItem)
+
+            Next
+            Me.ListView4.EndUpdate()
+
+            ItemChecked_aktiv = True
+        Catch ex As FileNotFoundException
+
+            Dim result As DialogResult = MessageBox.Show("An error occurred while reading the DAModmanager_Override.xml" & Environment.NewLine _
+                & ex.Message, "Info", MessageBoxButtons.AbortRetryIgnore)
+            If result = Windows.Forms.DialogResult.Ignore Then
+                MsgBox("RALVENOR-Modmanager will not work properly!", MsgBoxStyle.Critical)
+            ElseIf result = Windows.Forms.DialogResult.Retry Then
+                Call overrideXML_einlesen()
+            ElseIf result = Windows.Forms.DialogResult.Abort Then
+
+                Me.Close()
+
+            End If
+            Exit Sub
+        Catch ex As XmlException
+            Dim result As DialogResult = MessageBox.Show("An error occurred while reading the DAModmanager_Override.xml" & Environment.NewLine _
+                & ex.Message & Environment.NewLine & "they want the file repair?", "Info", MessageBoxButtons.YesNoCancel)
+
+            If result = Windows.Forms.DialogResult.Yes Then
+
+                Repar_xml(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\BioWare\Dragon Age\Settings\DAModmanager_Override.xml")
+                Call overrideXML_einlesen()
+
+            ElseIf result = Windows.Forms.DialogResult.No Then
+                MsgBox("RALVENOR-Modmanager will not work properly!", MsgBoxStyle.Critical)
+            ElseIf result = Windows.Forms.DialogResult.Cancel Then
+                Me.Close()
+
+            End If
+
+            Exit Sub
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Override Control Menü"
+
+    Private Sub UninstallToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UninstallToolStripMenuItem1.Click
+        On Error Resume Next
+        Dim slvitem_index As Integer = Me.ListView_GetItemIndex(Me.ListView4)
+        If slvitem_index > -1 Then
+            Dim antwort As MsgBoxResult = MsgBox("Do you really want to uninstall " & ListView4.Items(slvitem_index).Text & " ?", MsgBoxStyle.YesNo, "Uninstall")
+            If antwort = MsgBoxResult.Yes Then
+
+
+                Dim node As XmlNode
+                Dim fildnode As XmlNode
+                Dim configNodes As XmlNodeList
+                Dim Count As Integer = 0
+                Dim modname As String = ListView4.Items(slvitem_index).Text
+                Dim override_xml As String
+                override_xml = mySettings & "\DAModmanager_Override.xml"
+
+                Dim Xmldoc As New XmlDocument
+                Xmldoc.Load(override_xml)
+                configNodes = Xmldoc.SelectNodes("/OverrideList/OverrideItem")
+
+                For Each node In configNodes
+                    If node.ChildNodes.Item(0).InnerText = modname Then
+
+                        Dim symblinkdir1 As New DirectoryInfo(myDragonAge & "\modules\Single Player\override\" & modname)
+                        Dim symblinkdir2 As New DirectoryInfo(myDragonAge & "\packages\core\override\" & modname)
+                        If symblinkdir1.Exists Or symblinkdir2.Exists Then
+
+
+                            If symblinkdir1.Exists Then
+                                Directory.Delete(symblinkdir1.FullName, True)
+                            End If
+                            If symblinkdir2.Exists Then
+                                Directory.Delete(symblinkdir2.FullName, True)
+                            End If
+                        Else
+                            Dim override_folder_pfad As String = myDragonAge & "\modules\Single Player\override\"
+                            Dim override_folder_pfad_core As String = myDragonAge & "\packages\core\override\"
+
+                            For Each fildnode In node
+                                If fildnode.Name = "FileList" Then
+                                    For Each fileNode As XmlNode In fildnode
+                                        If fileNode.Name = "File_" & Count Then
+                                            If System.IO.File.Exists(override_folder_pfad & fileNode.InnerText) Then
+                                                System.IO.File.Delete(override_folder_pfad & fileNode.InnerText)
+                                            End If
+                                            If System.IO.File.Exists(override_folder_pfad_core & fileNode.InnerText) Then
+                                                System.IO.File.Delete(override_folder_pfad_core & fileNode.InnerText)
+                                            End If
+                                        End If
+                                        Count = Count + 1
+                                    Next
+                                End If
+
+                            Next
+
+                        End If
+
+                        node.ParentNode.RemoveChild(node)
+                        Xmldoc.Save(override_xml)
+
+                        Call overrideXML_einlesen()
+
+                        Me.LV_SelectFocus(Me.ListView4, ListView4.Items.Count, True)
+                    End If
+
+                Next
+
+
+            End If
+
+        End If
+
+    End Sub
+
+    Private Sub CMS_overrid_installed_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMS_overrid_installed.Opening
+        On Error Resume Next
+        Dim itemindex As Integer
+        itemindex = Me.ListView_GetItemIndex(Me.ListView4)
+
+        Dim Folder_ModData_core As String = myDragonAge & "\packages\core\override\" & ListView4.Items.Item(itemindex).Text
+        Dim Folder_ModData As String = myDragonAge & "\modules\Single Player\override\" & ListView4.Items.Item(itemindex).Text
+        If itemindex = -1 Then
+            UninstallToolStripMenuItem1.Enabled = False
+            CheckForCompatibilityToolStripMenuItem.Enabled = False
+            ToolStripMenuItem9.Enabled = False
+        Else
+            UninstallToolStripMenuItem1.Enabled = True
+            CheckForCompatibilityToolStripMenuItem.Enabled = True
+            If IO.File.Exists(Folder_ModData_core & "\OverrideConfig.xml") Then
+                ToolStripMenuItem9.Enabled = True
+            ElseIf IO.File.Exists(Folder_ModData & "\OverrideConfig.xml") Then
+                ToolStripMenuItem9.Enabled = True
+            Else
+                ToolStripMenuItem9.Enabled = False
+            End If
+
+        End If
+
+    End Sub
+
+#End Region
+
+#Region "Files Control Menü"
+
+    Private Sub CMS_dazip_folder_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMS_dazip_folder.Opening
+        On Error Resume Next
+        Dim itemindex As Integer
+        itemindex = Me.ListView_GetItemIndex(Me.ListView3)
+        If itemindex = -1 Then
+            OpenFolderToolStripMenuItem1.Enabled = False
+            InstallToolStripMenuItem.Enabled = False
+            RemoToolStripMenuItem.Enabled = False
+        Else
+            OpenFolderToolStripMenuItem1.Enabled = True
+            InstallToolStripMenuItem.Enabled = True
+            RemoToolStripMenuItem.Enabled = True
+        End If
+    End Sub
+
+    Private Sub InstallToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InstallToolStripMenuItem.Click
+        On Error Resume Next
+        Dim itemindex As Integer
+        Dim FileExtension As String
+        Dim sFileName As String
+        Dim sfullPath As String
+
+        itemindex = Me.ListView_GetItemIndex(Me.ListView3)
+        sfullPath = Me.ListView3.Items.Item(itemindex).Tag
+
+        sFileName = IO.Path.GetFileName(sfullPath)
+        FileExtension = IO.Path.GetExtension(sfullPath)
+
+
+        If itemindex = -1 Then
+        Else
+            If FileExtension = ".dazip" Then
+
+                Dim antwort As MsgBoxResult = MsgBox("Do you really want to install " & sFileName & " ?", MsgBoxStyle.YesNo, "Install")
+                If antwort = MsgBoxResult.Yes Then
+                    dazip_install(sfullPath)
+                End If
+            ElseIf FileExtension = ".override" Then
+
+                Dim antwort As MsgBoxResult = MsgBox("Do you really want to install " & sFileName & " ?", MsgBoxStyle.YesNo, "Install")
+                If antwort = MsgBoxResult.Yes Then
+                    override_install(sfullPath)
+                End If
+            Else
+                MsgBox(sFileName & " is not a dazip or override!", MsgBoxStyle.Critical)
+
+            End If
+        End If
+
+    End Sub
+
+    Private Sub RemoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoToolStripMenuItem.Click
+        On Error Resume Next
+        Dim itemindex As Integer
+        Dim sfullPath As String
+        Dim sFileName As String
+        itemindex = Me.ListView_GetItemIndex(Me.ListView3)
+        sfullPath = Me.ListView3.Items.Item(itemindex).Tag
+        sFileName = IO.Path.GetFileName(sfullPath)
+        If itemindex = -1 Then
+        Else
+            Dim antwort As MsgBoxResult = MsgBox("Do you really want to delete " & sFileName & " ?", MsgBoxStyle.YesNo, "Delete")
+            If antwort = MsgBoxResult.Yes Then
+                System.IO.File.Delete(sfullPath)
+                Call lade_Mods(0)
+            End If
+        End If
+
+    End Sub
+#End Region
+
+#Region "Selektion und Anzeige Controls"
+    Private Sub ListView3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView3.SelectedIndexChanged
+        On Error Resume Next
+
+        Dim itemindex As Integer
+        Dim sfullPath As String
+        Dim FileExtension As String
+        Dim sFileName As String
+        itemindex = Me.ListView_GetItemIndex(Me.ListView3)
+        sfullPath = Me.ListView3.Items.Item(itemindex).Tag
+        sFileName = IO.Path.GetFileName(sfullPath)
+        FileExtension = IO.Path.GetExtension(sfullPath)
+
+        If itemindex = -1 Then
+        Else
+            If FileExtension = ".dazip" Then
+                Dim configNodes As XmlNodeList
+                Dim node As XmlNode
+                Dim childNode As XmlNode
+                Dim der_xml_text As String
+                Dim docOverride As New XmlDocument
+                der_xml_text = xml_aus_zip_Lesen(sfullPath)
+                docOverride.LoadXml(der_xml_text)
+                configNodes = docOverride.SelectNodes("/Manifest/AddInsList/AddInItem")
+                For Each node In configNodes
+
+                    For Each childNode In node
+                        If childNode.Name = "Title" Then
+                            Dim xlweTit As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.Label8.Text = xlweTit
+                        End If
+                        If childNode.Name = "Description" Then
+                            Dim xlweDes As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.TextBox1.Text = xlweDes
+                        End If
+                        If childNode.Name = "URL" Then
+                            Dim xlweURL As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.LinkLabel1.Text = xlweURL
+                        End If
+                        If childNode.Name = "ReleaseDate" Then
+                            Dim xlweRel As String = childNode.InnerText
+                            Me.Label10.Text = xlweRel
+                        End If
+                        If childNode.Name = "Version" Then
+                            Dim xlweVer As String = childNode.InnerText
+                            Me.Label9.Text = xlweVer
+                        End If
+                        If childNode.Name = "GameVersion" Then
+                            Dim xlweGam As String = childNode.InnerText
+                            Me.Label11.Text = xlweGam
+                        End If
+                        If childNode.Name = "Publisher" Then
+                            Dim xlwePub As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.Label12.Text = xlwePub
+                        End If
+                    Next
+                Next
+            ElseIf FileExtension = ".override" Then
+
+                Dim configNodes As XmlNodeList
+                Dim node As XmlNode
+                Dim childNode As XmlNode
+                Dim der_xml_text As String
+                Dim docOverride As New XmlDocument
+                der_xml_text = xml_aus_zip_Lesen(sfullPath)
+                docOverride.LoadXml(der_xml_text)
+                configNodes = docOverride.SelectNodes("/OverrideList/OverrideItem")
+                For Each node In configNodes
+
+                    For Each childNode In node
+                        If childNode.Name = "Title" Then
+                            Dim xlweTit As String = childNode.InnerText
+                            Me.Label8.Text = xlweTit
+                        End If
+                        If childNode.Name = "Description" Then
+                            Dim xlweDes As String = childNode.InnerText
+                            Me.TextBox1.Text = xlweDes
+                        End If
+                        If childNode.Name = "URL" Then
+                            Dim xlweURL As String = childNode.InnerText
+                            Me.LinkLabel1.Text = xlweURL
+                        End If
+                        If childNode.Name = "ReleaseDate" Then
+                            Dim xlweRel As String = childNode.InnerText
+                            Me.Label10.Text = xlweRel
+                        End If
+                        If childNode.Name = "Version" Then
+                            Dim xlweVer As String = childNode.InnerText
+                            Me.Label9.Text = xlweVer
+                        End If
+                        If childNode.Name = "GameVersion" Then
+                            Dim xlweGam As String = childNode.InnerText
+                            Me.Label11.Text = xlweGam
+                        End If
+                        If childNode.Name = "Publisher" Then
+                            Dim xlwePub As String = childNode.InnerText
+                            Me.Label12.Text = xlwePub
+                        End If
+                    Next
+                Next
+
+            End If
+        End If
+
+    End Sub
+
+    Public Function prüfen_ob_addin_vorhanden(ByVal sDatei As String, Optional ByVal sVersionscheck As Integer = 0) As Boolean
+        On Error Resume Next
+        Dim DokumentOverride As String = mySettings & "\AddIns.xml"
+        Dim xmlDok As New XmlDocument
+        Dim sModName As String = ""
+        Dim sansModName As String = ""
+        Dim sModVersion As String = ""
+        Dim sansModVersion As String = ""
+        ' Zu Beginn als "Nein - nicht installiert" annehmen...
+        Dim bGefunden As Boolean = False
+
+        Dim xmlDokZip As New XmlDocument
+        xmlDokZip.LoadXml(xml_aus_zip_Lesen(sDatei))
+        Dim configNodes As XmlNodeList = xmlDokZip.SelectNodes("/Manifest/AddInsList/AddInItem")
+        Dim addInItem As XmlNode
+        For Each addInItem In configNodes
+
+            sModName = addInItem.Attributes.GetNamedItem("Name").Value
+            For Each childNode As XmlNode In addInItem
+                If childNode.Name = "Version" Then
+                    sModVersion = childNode.InnerText
+                End If
+            Next
+        Next
+
+        xmlDok.Load(DokumentOverride)
+        Dim configNodes_AddIns As XmlNodeList = xmlDok.SelectNodes("/AddInsList/AddInItem")
+        For Each addInItem_ansIns As XmlNode In configNodes_AddIns
+
+            If addInItem_ansIns.Attributes.GetNamedItem("Name").Value = sModName Then
+
+                sansModName = addInItem_ansIns.Attributes.GetNamedItem("Name").Value
+
+                For Each childNode_ansIns As XmlNode In addInItem_ansIns
+
+                    If childNode_ansIns.Name = "Version" Then
+                        sansModVersion = childNode_ansIns.InnerText
+                    End If
+                Next
+            End If
+        Next
+
+        'Soll nur Name geprüft werden?
+        If sVersionscheck = 0 Then
+
+            'Nur Namensprüfung
+            If sansModName = sModName Then
+                bGefunden = True
+            Else
+                bGefunden = False
+            End If
+
+            'Soll die angegebene Datei zum installierten Mod in EINER höheren Version geprüft werden?
+        ElseIf sVersionscheck = 1 Then
+
+            If sansModName = sModName Then
+
+                If sModVersion > sansModVersion Then
+                    bGefunden = True
+                Else
+                    bGefunden = False
+                End If
+
+            Else
+                bGefunden = False
+            End If
+
+            'Soll die angegebene Datei zum installierten Mod in EINER tieferen Version geprüft werden?
+        ElseIf sVersionscheck = 2 Then
+
+            If sansModName = sModName Then
+                If sModVersion < sansModVersion Then
+                    bGefunden = True
+                Else
+                    bGefunden = False
+                End If
+
+            Else
+                bGefunden = False
+            End If
+
+        End If
+
+        Return bGefunden
+    End Function
+
+
+#End Region
+
+End Class
