@@ -467,6 +467,88 @@ Partial Class Form1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The AddInItem of AddIns.xml whose Title is the text of the ListView2 row at iIndex, or Nothing.
+    ''' </summary>
+    Private Function AddIn_suchen(ByVal iIndex As Integer) As XmlNode
+        Dim xml As XmlDocument = New XmlDocument
+        xml.Load(mySettings & "\AddIns.xml")
+        For Each Node As XmlNode In xml.SelectNodes("/AddInsList/AddInItem")
+            If Node.ChildNodes.Item(0).Attributes.GetNamedItem("DefaultText").Value = ListView2.Items(iIndex).Text Then
+                Return Node
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Shows the installed add-in at the ListView2 index in the details panel.
+    ''' </summary>
+    Private Sub xml_auslesen(ByVal iIndex As Integer)
+        On Error Resume Next
+        Dim AddInItem As XmlNode = AddIn_suchen(iIndex)
+        If AddInItem Is Nothing Then Exit Sub
+        For Each childNode As XmlNode In AddInItem.ChildNodes
+            Select Case childNode.Name
+                Case "Title" : Label8.Text = childNode.Attributes.GetNamedItem("DefaultText").Value
+                Case "Description" : TextBox1.Text = childNode.Attributes.GetNamedItem("DefaultText").Value
+                Case "URL" : LinkLabel1.Text = childNode.Attributes.GetNamedItem("DefaultText").Value
+                Case "ReleaseDate" : Label10.Text = childNode.InnerText
+                Case "Version" : Label9.Text = childNode.InnerText
+                Case "GameVersion" : Label11.Text = childNode.InnerText
+                Case "Publisher" : Label12.Text = childNode.Attributes.GetNamedItem("DefaultText").Value
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The UID of the add-in at the ListView2 index: its folder name under myAddIns.
+    ''' </summary>
+    Private Function dazip_folder_name(ByVal iIndex As Integer) As String
+        Dim AddInItem As XmlNode = AddIn_suchen(iIndex)
+        If AddInItem Is Nothing Then Return ""
+        Return AddInItem.Attributes.GetNamedItem("UID").Value
+    End Function
+
+    ''' <summary>
+    ''' Selects and shows the row at iPosition, counting from 1, and focuses the list when bFocus.
+    ''' </summary>
+    Public Sub LV_SelectFocus(ByVal lv As ListView, ByVal iPosition As Integer, ByVal bFocus As Boolean)
+        If lv.Items.Count = 0 Then Exit Sub
+        lv.Items(iPosition - 1).Selected = True
+        lv.Items(iPosition - 1).EnsureVisible()
+        If bFocus Then lv.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Rewrites a malformed AddIns.xml or DAModmanager_Override.xml, keeping every item element read
+    ''' whole before the fault under the same root element.
+    ''' </summary>
+    Public Sub Repar_xml(ByVal sPfad As String)
+        Dim sRoot As String = ""
+        Dim sItems As New System.Text.StringBuilder
+        Try
+            Using reader As XmlReader = XmlReader.Create(sPfad)
+                reader.MoveToContent()
+                sRoot = reader.Name
+                reader.Read()
+                While Not reader.EOF
+                    If reader.NodeType = XmlNodeType.Element Then
+                        sItems.Append(reader.ReadOuterXml())
+                    Else
+                        reader.Read()
+                    End If
+                End While
+            End Using
+        Catch ex As XmlException
+            ' Was bis zum Fehler ganz gelesen wurde, bleibt.
+        End Try
+        If sRoot = "" Then sRoot = If(Path.GetFileName(sPfad) = "AddIns.xml", "AddInsList", "OverrideList")
+        Dim xml As XmlDocument = New XmlDocument
+        xml.LoadXml("<" & sRoot & ">" & sItems.ToString() & "</" & sRoot & ">")
+        xml.Save(sPfad)
+    End Sub
+
 #End Region
 #End Region
 End Class

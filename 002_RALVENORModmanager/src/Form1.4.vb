@@ -598,6 +598,45 @@ Partial Friend Class Form1
         Return bGefunden
     End Function
 
+    ''' <summary>
+    ''' The override twin of prüfen_ob_addin_vorhanden: 0 = an item of the package's Name is
+    ''' installed, 1 = the package's Version is greater than the installed one, 2 = smaller.
+    ''' </summary>
+    Public Function prüfen_ob_override_vorhanden(ByVal sDatei As String, Optional ByVal sVersionscheck As Integer = 0) As Boolean
+        Try
+            Dim xmlDokZip As New XmlDocument
+            Dim xmlDok As New XmlDocument
+            xmlDokZip.LoadXml(xml_aus_zip_Lesen(sDatei))
+            xmlDok.Load(mySettings & "\DAModmanager_Override.xml")
+            Dim OverrideItem As XmlNode = xmlDokZip.SelectSingleNode("/OverrideList/OverrideItem")
+            Dim sModName As String = OverrideItem.Attributes.GetNamedItem("Name").Value
+            Dim sModVersion As String = OverrideItem.Item("Version").InnerText
+            For Each ansItem As XmlNode In xmlDok.SelectNodes("/OverrideList/OverrideItem")
+                If ansItem.Attributes.GetNamedItem("Name").Value = sModName Then
+                    Dim sansModVersion As String = ansItem.Item("Version").InnerText
+                    'Nur Namensprüfung, oder in EINER höheren (1) oder tieferen (2) Version?
+                    Return sVersionscheck = 0 OrElse (sVersionscheck = 1 AndAlso sModVersion > sansModVersion) OrElse (sVersionscheck = 2 AndAlso sModVersion < sansModVersion)
+                End If
+            Next
+        Catch ex As Exception
+            ' Ein unlesbares Paket gilt als nicht installiert.
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The text of Manifest.xml in a .dazip or .override package, or "" when it holds none.
+    ''' </summary>
+    Public Function xml_aus_zip_Lesen(ByVal sPfad As String) As String
+        Using zf As New ZipFile(sPfad)
+            Dim entry As ZipEntry = zf.GetEntry("Manifest.xml")
+            If entry Is Nothing Then Return ""
+            Using reader As New StreamReader(zf.GetInputStream(entry))
+                Return reader.ReadToEnd()
+            End Using
+        End Using
+    End Function
+
 
 #End Region
 
