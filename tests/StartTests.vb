@@ -1,0 +1,23 @@
+<Collection("Modmanager")>
+Public Class StartTests
+
+    Private ReadOnly App As ModmanagerFixture
+
+    Public Sub New(ByVal Fixture As ModmanagerFixture)
+        App = Fixture
+    End Sub
+
+    <Fact>
+    Public Sub FirstStart_WritesTheOptionsAndListsThemByCategory()
+        Dim sIni As String = File.ReadAllText(ModmanagerFixture.IniDatei)
+        Assert.Contains("RALVENOR_exe=" & Path.Combine(ModmanagerFixture.Wurzel, "game") & "\bin_ship\daorigins.exe", sIni)
+        Assert.Contains("automatic compatibility check=Yes", sIni)
+        Assert.Contains("Dragon Age Folder=" & Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\BioWare\Dragon Age", sIni)
+
+        Dim Zeilen As List(Of String) = App.Lesen(Function() App.Form.PropertyGridEx1.Item.Select(Function(p) p.Category & "/" & p.Name).ToList())
+        Assert.Contains("Program path/RALVENOR_exe", Zeilen)
+        Assert.Contains("Dragon Age: Origins/Settings Folder", Zeilen)
+        Assert.Equal(11, Zeilen.Count)
+    End Sub
+
+End Class
