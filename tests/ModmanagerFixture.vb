@@ -122,8 +122,9 @@ Public Class ModmanagerFixture
     End Function
 
     Private Sub Dialoge_beantworten(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f Is Form OrElse Not f.Visible OrElse Erledigt.Contains(f) Then Continue For
+        ' The newest first, one a tick: a message box that a dialog's Load shows comes before it.
+        Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o IsNot Form AndAlso o.Visible AndAlso Not Erledigt.Contains(o))
+        If f IsNot Nothing Then
             Erledigt.Add(f)
             Dim Text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Meldungen.Add(If(Text Is Nothing, f.Text, CStr(Text.GetValue(f))))
@@ -132,7 +133,7 @@ Public Class ModmanagerFixture
             Else
                 Antworten.Dequeue()(f)
             End If
-        Next
+        End If
     End Sub
 
     ''' <summary>

@@ -14,16 +14,21 @@ Partial Class Form1
 #Region "ExpTree3_NodeMouseClick"
 
     Public Sub ExpTree3_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles ExpTree3.NodeMouseClick
+        Call Dateien_auflisten(ListView1, e.Node.FullPath)
+    End Sub
+
+    ''' <summary>
+    ''' Lists the files of the folder in lv, each with its full path in Tag.
+    ''' </summary>
+    Public Sub Dateien_auflisten(ByVal lv As ListView, ByVal sOrdner As String)
         Dim di As DirectoryInfo
-        Dim selectedNode As TreeNode
         Dim fiCurr As FileInfo
         Dim lvwitem As ListViewItem
         Me.Cursor = Cursors.WaitCursor
-        ListView1.BeginUpdate()
-        ListView1.Items.Clear()
+        lv.BeginUpdate()
+        lv.Items.Clear()
         Try
-            selectedNode = e.Node
-            di = New DirectoryInfo(selectedNode.FullPath)
+            di = New DirectoryInfo(sOrdner)
             For Each fiCurr In di.GetFiles()
                 lvwitem = New ListViewItem(fiCurr.Name, "file")
                 lvwitem.SubItems.Add(fiCurr.Length.ToString())
@@ -31,12 +36,12 @@ Partial Class Form1
                 'Das Tag-Property des LViewItem einen String anfügen, welcher
                 'den Gesamt-Pfad der Datei enthält:
                 lvwitem.Tag = fiCurr.FullName
-                ListView1.Items.Add(lvwitem)
+                lv.Items.Add(lvwitem)
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        ListView1.EndUpdate()
+        lv.EndUpdate()
         Me.Cursor = Cursors.Default
     End Sub
 #End Region
@@ -65,6 +70,29 @@ Partial Class Form1
     End Sub
 
 #End Region
+
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Not File.Exists(Options.ini_Path) Then
+            Call create_Options_ini()
+        End If
+        Call load_Options()
+        If Directory.Exists(mySettings) And Not File.Exists(mySettings & "\DAModmanager_Override.xml") Then
+            Call xml_erstellen_Manifest()
+        End If
+        Call AddinXML_einlesen()
+        Call overrideXML_einlesen()
+        ' "show all" lists the package folders through lade_Mods(0).
+        ToolStripComboBox1.SelectedIndex = 0
+        ExpTree2.RootFolder = MyDocuments
+        ExpTree3.RootFolder = myScreenshots
+        ExpTree4.RootFolder = myDragonAge
+    End Sub
+
+    Private Sub PropertyGridEx1_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles PropertyGridEx1.PropertyValueChanged
+        ' Rows and categories are named after the keys and sections of the options INI.
+        ini.SetINIString(ini_Path, PropertyGridEx1.SelectedGridItem.Parent.Label, PropertyGridEx1.SelectedGridItem.Label, PropertyGridEx1.SelectedGridItem.Value)
+        Call load_Options()
+    End Sub
 
     Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         DisplayControl.BackgroundImage.Dispose()
@@ -202,7 +230,7 @@ Partial Class Form1
         End If
     End Sub
 
-    Private Sub ListView2_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView2.DragEnter
+    Private Sub ListView2_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView2.DragEnter, ListView4.DragEnter
         ' Wenn das Objekt, welches über das Form1.Control gezogen wurde, Dateien enthält ..
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             ' .. Den Effekt auf 'Copy' setzen, was bedeutet, dass, wenn man das Objekt
@@ -213,7 +241,7 @@ Partial Class Form1
         End If
     End Sub
 
-    Private Sub ListView2_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView2.DragOver
+    Private Sub ListView2_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView2.DragOver, ListView3.DragOver, ListView4.DragOver, ListView5.DragOver
         Me.Activate()
     End Sub
 
@@ -232,16 +260,18 @@ Partial Class Form1
 
             xml.Load(sDatei)
             NodeList = xml.SelectNodes("/AddInsList/AddInItem")
+            ' The list is read again once the check is done: emptied inside ItemCheck, it leaves
+            ' the ListView an item that belongs to no list.
             For Each Node In NodeList
                 If Node.ChildNodes.Item(0).Attributes.GetNamedItem("DefaultText").Value = sSelectedItem Then
                     If e.NewValue = Windows.Forms.CheckState.Checked Then
                         Node.Attributes("Enabled").InnerText = "1"
                         xml.Save(sDatei)
-                        Call AddinXML_einlesen()
+                        BeginInvoke(New MethodInvoker(AddressOf AddinXML_einlesen))
                     Else
                         Node.Attributes("Enabled").InnerText = "0"
                         xml.Save(sDatei)
-                        Call AddinXML_einlesen()
+                        BeginInvoke(New MethodInvoker(AddressOf AddinXML_einlesen))
                     End If
                 End If
             Next
@@ -292,6 +322,16 @@ Partial Class Form1
                     End If
                 Next
             End If
+        End If
+    End Sub
+
+    Private Sub ConfigToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfigToolStripMenuItem.Click
+        On Error Resume Next
+        Dim iSelectedListIndex As Integer = ListView_GetItemIndex(ListView2)
+        If iSelectedListIndex > -1 Then
+            Dim ModSettings As New Mod_settings
+            ModSettings.sModPath = myAddIns & "\" & dazip_folder_name(iSelectedListIndex)
+            ModSettings.ShowDialog(Me)
         End If
     End Sub
 

@@ -114,6 +114,31 @@ Partial Friend Class Form1
 
     End Sub
 
+    Private Sub ListView4_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView4.Resize
+        CH_installed_override.Width = ListView4.Width
+    End Sub
+
+    ''' <summary>
+    ''' Installs dropped .override files, or the package of a row dragged from ListView3.
+    ''' </summary>
+    Private Sub ListView4_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView4.DragDrop
+        Dim Contents() As String
+        If e.Data.GetDataPresent("System.Windows.Forms.ListViewItem", False) Then
+            Contents = New String() {CType(e.Data.GetData("System.Windows.Forms.ListViewItem"), ListViewItem).Tag}
+        Else
+            Contents = e.Data.GetData(DataFormats.FileDrop)
+        End If
+        For Each DD_Datei As String In Contents
+            If Path.GetExtension(DD_Datei) = ".override" Then
+                If MsgBox("Do you really want to install " & Path.GetFileName(DD_Datei) & " ?", MsgBoxStyle.YesNo, "Install") = MsgBoxResult.Yes Then
+                    Call override_install(DD_Datei)
+                End If
+            Else
+                MsgBox(Path.GetFileName(DD_Datei) & " is not an override!", MsgBoxStyle.Critical)
+            End If
+        Next
+    End Sub
+
     Sub override_install(ByVal sfullPath As String)
         On Error Resume Next
         If prüfen_ob_override_vorhanden(sfullPath, 0) = False Then
@@ -305,6 +330,23 @@ Partial Friend Class Form1
 
     End Sub
 
+    Private Sub CheckForCompatibilityToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForCompatibilityToolStripMenuItem.Click
+        override_comp_check.CheckForCompatibility(Me.ListView_GetItemIndex(Me.ListView4))
+    End Sub
+
+    Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click
+        On Error Resume Next
+        Dim itemindex As Integer = Me.ListView_GetItemIndex(Me.ListView4)
+        If itemindex > -1 Then
+            Dim Override_Config As New OverrideConfig
+            Override_Config.sOverridePath = myDragonAge & "\packages\core\override\" & ListView4.Items.Item(itemindex).Text
+            If Not IO.File.Exists(Override_Config.sOverridePath & "\OverrideConfig.xml") Then
+                Override_Config.sOverridePath = myDragonAge & "\modules\Single Player\override\" & ListView4.Items.Item(itemindex).Text
+            End If
+            Override_Config.ShowDialog(Me)
+        End If
+    End Sub
+
     Private Sub CMS_overrid_installed_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMS_overrid_installed.Opening
         On Error Resume Next
         Dim itemindex As Integer
@@ -348,6 +390,71 @@ Partial Friend Class Form1
             InstallToolStripMenuItem.Enabled = True
             RemoToolStripMenuItem.Enabled = True
         End If
+    End Sub
+
+    Private Sub OpenFolderToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFolderToolStripMenuItem1.Click
+        On Error Resume Next
+        Dim itemindex As Integer = Me.ListView_GetItemIndex(Me.ListView3)
+        If itemindex > -1 Then
+            Shell("explorer /e,/select,""" & Me.ListView3.Items.Item(itemindex).Tag & """", AppWinStyle.NormalFocus)
+        End If
+    End Sub
+
+    Private Sub WithToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WithToolStripMenuItem.Click
+        On Error Resume Next
+        Dim itemindex As Integer = Me.ListView_GetItemIndex(Me.ListView3)
+        If itemindex > -1 Then
+            Call ShowFileOpenWithDlg(Me.ListView3.Items.Item(itemindex).Tag)
+        End If
+    End Sub
+
+    Private Sub View_ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LargeIconToolStripMenuItem.Click, SmallIconToolStripMenuItem.Click, ListToolStripMenuItem.Click, DetailsToolStripMenuItem.Click
+        If sender Is LargeIconToolStripMenuItem Then
+            ListView3.View = View.LargeIcon
+        ElseIf sender Is SmallIconToolStripMenuItem Then
+            ListView3.View = View.SmallIcon
+        ElseIf sender Is ListToolStripMenuItem Then
+            ListView3.View = View.List
+        Else
+            ListView3.View = View.Details
+        End If
+    End Sub
+
+    Private Sub GgggToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GgggToolStripMenuItem.Click
+        Call AddinXML_einlesen()
+        Call overrideXML_einlesen()
+        Call ToolStripComboBox1_SelectedIndexChanged(ToolStripComboBox1, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Starts dragging a package onto the lists of installed add-ins and overrides.
+    ''' </summary>
+    Private Sub ListView3_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles ListView3.ItemDrag
+        ListView3.DoDragDrop(e.Item, DragDropEffects.Move)
+    End Sub
+
+    Private Sub ListView3_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView3.DragEnter, ListView5.DragEnter
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            e.Effect = DragDropEffects.Copy
+        Else
+            e.Effect = DragDropEffects.None
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Copies dropped packages into their folders and lists them with the filter shown.
+    ''' </summary>
+    Private Sub ListView3_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView3.DragDrop
+        For Each DD_Datei As String In e.Data.GetData(DataFormats.FileDrop)
+            If Path.GetExtension(DD_Datei) = ".dazip" Then
+                File.Copy(DD_Datei, Options.myDAzip & "\" & Path.GetFileName(DD_Datei), True)
+            ElseIf Path.GetExtension(DD_Datei) = ".override" Then
+                File.Copy(DD_Datei, Options.myOverride & "\" & Path.GetFileName(DD_Datei), True)
+            Else
+                MsgBox(Path.GetFileName(DD_Datei) & " is not a dazip or override!", MsgBoxStyle.Critical)
+            End If
+        Next
+        Call ToolStripComboBox1_SelectedIndexChanged(ToolStripComboBox1, EventArgs.Empty)
     End Sub
 
     Private Sub InstallToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InstallToolStripMenuItem.Click
@@ -637,6 +744,153 @@ Partial Friend Class Form1
         End Using
     End Function
 
+
+#End Region
+
+
+#Region "Folder browser"
+
+    Private Sub ExpTree4_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles ExpTree4.NodeMouseClick
+        ToolStripTextBox1.Text = e.Node.FullPath
+        Call Dateien_auflisten(ListView5, e.Node.FullPath)
+    End Sub
+
+    ''' <summary>
+    ''' Copies dropped files into the folder shown; an existing file is replaced only after a Yes.
+    ''' </summary>
+    Private Sub ListView5_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView5.DragDrop
+        Dim sOrdner As String = ToolStripTextBox1.Text
+        If sOrdner = "" Then Exit Sub
+        For Each DD_Datei As String In e.Data.GetData(DataFormats.FileDrop)
+            Dim sZiel As String = Path.Combine(sOrdner, Path.GetFileName(DD_Datei))
+            If Not File.Exists(sZiel) OrElse MsgBox(Path.GetFileName(DD_Datei) & " already exists. Do you want to replace it?", MsgBoxStyle.YesNo, "Copy") = MsgBoxResult.Yes Then
+                File.Copy(DD_Datei, sZiel, True)
+            End If
+        Next
+        Call Dateien_auflisten(ListView5, sOrdner)
+    End Sub
+
+#End Region
+
+#Region "Override creator"
+
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+        Dim Dialog As New New_override_Packet_Dialog
+        If Dialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            ListBox1.Items.Clear()
+            For Each Feld As TextBox In New TextBox() {TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8}
+                Feld.Clear()
+            Next
+            TextBox2.Text = Dialog.TextBox1.Text
+        End If
+    End Sub
+
+    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
+        If ExpTree2.SelectedNode Is Nothing Then Exit Sub
+        For Each sDatei As String In Directory.GetFiles(ExpTree2.SelectedNode.FullPath)
+            If Not ListBox1.Items.Contains(sDatei) Then ListBox1.Items.Add(sDatei)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes title.override into myOverride: Manifest.xml and the files under
+    ''' BioWare\Dragon Age\packages\core\override\title, as override_install reads them.
+    ''' </summary>
+    Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
+        Dim sTitle As String = TextBox2.Text
+        If sTitle = "" Or ListBox1.Items.Count = 0 Then
+            MsgBox("Please enter a title and add files!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        Me.Cursor = Cursors.WaitCursor
+        Dim sBauOrdner As String = myTemp & "\DAMM_override_folder"
+        Dim sDateiOrdner As String = sBauOrdner & "\BioWare\Dragon Age\packages\core\override\" & sTitle
+        Directory.CreateDirectory(sDateiOrdner)
+
+        Dim xmlDoc As New XmlDocument
+        xmlDoc.AppendChild(xmlDoc.CreateXmlDeclaration("1.0", "UTF-8", vbNullString))
+        Dim OverrideItem As XmlElement = xmlDoc.AppendChild(xmlDoc.CreateElement("OverrideList")).AppendChild(xmlDoc.CreateElement("OverrideItem"))
+        OverrideItem.SetAttribute("Name", sTitle)
+        Dim Felder() As String = {"Title", "Description", "URL", "ReleaseDate", "Version", "GameVersion", "Publisher"}
+        Dim Werte() As TextBox = {TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8}
+        For i As Integer = 0 To Felder.Length - 1
+            OverrideItem.AppendChild(xmlDoc.CreateElement(Felder(i))).InnerText = Werte(i).Text
+        Next
+        Dim FileList As XmlNode = OverrideItem.AppendChild(xmlDoc.CreateElement("FileList"))
+        For i As Integer = 0 To ListBox1.Items.Count - 1
+            Dim sDatei As String = ListBox1.Items(i)
+            FileList.AppendChild(xmlDoc.CreateElement("File_" & i)).InnerText = Path.GetFileName(sDatei)
+            File.Copy(sDatei, sDateiOrdner & "\" & Path.GetFileName(sDatei), True)
+        Next
+        xmlDoc.Save(sBauOrdner & "\Manifest.xml")
+
+        Dim fz As New FastZip
+        fz.CreateZip(myOverride & "\" & sTitle & ".override", sBauOrdner, True, "")
+        Directory.Delete(sBauOrdner, True)
+        Call ToolStripComboBox1_SelectedIndexChanged(ToolStripComboBox1, EventArgs.Empty)
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub CMS_override_creator_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMS_override_creator.Opening
+        DeletToolStripMenuItem.Enabled = ListBox1.SelectedIndex > -1
+        DeleteAllToolStripMenuItem.Enabled = ListBox1.Items.Count > 0
+    End Sub
+
+    Private Sub DeletToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeletToolStripMenuItem.Click
+        If ListBox1.SelectedIndex > -1 Then ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
+    End Sub
+
+    Private Sub DeleteAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteAllToolStripMenuItem.Click
+        ListBox1.Items.Clear()
+    End Sub
+
+#End Region
+
+#Region "Start menu and DAUpdaterSvc"
+
+    Private Sub StartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click, ToolStripMenuItem2.Click, ToolStripMenuItem3.Click
+        Dim sProgramm As String = RALVENOR_Toolset
+        If sender Is ToolStripMenuItem1 Then
+            sProgramm = RALVENOR
+        ElseIf sender Is ToolStripMenuItem2 Then
+            sProgramm = RALVENOR_Config
+        End If
+        Try
+            Process.Start(sProgramm)
+        Catch ex As Exception
+            MsgBox("Fehler!" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The service check of DraneRo: shows the service's status and abilities, and starts it when
+    ''' it is stopped.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Try
+            ServiceController1.ServiceName = TextBox9.Text
+            Call Dienst_anzeigen()
+            If ServiceController1.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
+                ServiceController1.Start()
+                ' Status is cached after the first read, so the loop needs Refresh to see a change.
+                While ServiceController1.Status = ServiceProcess.ServiceControllerStatus.Stopped
+                    Threading.Thread.Sleep(1000)
+                    ServiceController1.Refresh()
+                End While
+                Call Dienst_anzeigen()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
+    Private Sub Dienst_anzeigen()
+        With ServiceController1
+            DataGridView1.Rows.Add(.Status.ToString(), .CanPauseAndContinue, .CanShutdown, .CanStop)
+            Label21.Text = .Status.ToString()
+            ToolStripStatusLabel3.Text = .Status.ToString()
+        End With
+    End Sub
 
 #End Region
 
