@@ -121,6 +121,17 @@ Public Class ModmanagerFixture
         Return Sub(f) f.DialogResult = Knopf
     End Function
 
+    ''' <summary>
+    ''' Waits for the line that the shell's explorer or RUNDLL32 notes when the program starts them.
+    ''' </summary>
+    Public Shared Sub Erwarten(ByVal sZeile As String)
+        Dim Ende As Date = Date.Now.AddSeconds(10)
+        While Not (File.Exists(Protokoll) AndAlso File.ReadAllLines(Protokoll).Contains(sZeile))
+            Assert.True(Date.Now < Ende, "not started: " & sZeile)
+            Thread.Sleep(100)
+        End While
+    End Sub
+
     Private Sub Dialoge_beantworten(ByVal sender As Object, ByVal e As EventArgs)
         ' The newest first, one a tick: a message box that a dialog's Load shows comes before it.
         Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o IsNot Form AndAlso o.Visible AndAlso Not Erledigt.Contains(o))

@@ -20,4 +20,16 @@ Public Class StartTests
         Assert.Equal(11, Zeilen.Count)
     End Sub
 
+    <Fact>
+    Public Sub OptionEdited_IsWrittenAndFollowed_AndYesNoOffersJustThose()
+        Dim Ergebnis As String() = App.Lesen(Function()
+                                                 ModmanagerFixture.Bearbeiten(App.Form.PropertyGridEx1, "Program path", "RALVENOR_Toolset_exe", "/opt/toolset.exe")
+                                                 Dim Zeile As GridItem = App.Form.PropertyGridEx1.SelectedGridItem.Parent.Parent.GridItems("RALVENOR-Modmanager Options").GridItems("automatic compatibility check")
+                                                 Return {RALVENOR_Modmanager.Options.RALVENOR_Toolset, String.Join("/", Zeile.PropertyDescriptor.Converter.GetStandardValues().Cast(Of String)())}
+                                             End Function)
+
+        Assert.Equal({"/opt/toolset.exe", "No/Yes"}, Ergebnis)
+        Assert.Contains("RALVENOR_Toolset_exe=/opt/toolset.exe", File.ReadAllLines(ModmanagerFixture.IniDatei))
+    End Sub
+
 End Class
