@@ -29,16 +29,24 @@ Public Class PackageListTests
         Assert.Contains("dropped.override", Pakete())
     End Sub
 
-    <Fact>
-    Public Sub Remove_DeletesThePackage()
-        Dim sPaket As String = ModmanagerFixture.DAzip & "/removed.dazip"
+    ''' <summary>
+    ''' Puts an empty package into the package folder, lists the folder anew and selects it.
+    ''' </summary>
+    Private Function Ausgewählt(ByVal sName As String) As String
+        Dim sPaket As String = ModmanagerFixture.DAzip & "/" & sName
         File.WriteAllText(sPaket, "")
-
         App.Ausführen(Sub()
                           App.Form.GgggToolStripMenuItem.PerformClick()
                           App.Form.ListView3.Items.Cast(Of ListViewItem)().Single(Function(i) i.Tag = sPaket).Selected = True
-                          App.Form.RemoToolStripMenuItem.PerformClick()
-                      End Sub, ModmanagerFixture.Klick(DialogResult.Yes))
+                      End Sub)
+        Return sPaket
+    End Function
+
+    <Fact>
+    Public Sub Remove_DeletesThePackage()
+        Dim sPaket As String = Ausgewählt("removed.dazip")
+
+        App.Ausführen(Sub() App.Form.RemoToolStripMenuItem.PerformClick(), ModmanagerFixture.Klick(DialogResult.Yes))
 
         Assert.False(File.Exists(sPaket))
         Assert.DoesNotContain("removed.dazip", Pakete())
@@ -46,12 +54,9 @@ Public Class PackageListTests
 
     <Fact>
     Public Sub OpenFolderAndOpenWith_HandThePackageToTheShell()
-        Dim sPaket As String = ModmanagerFixture.DAzip & "/opened.dazip"
-        File.WriteAllText(sPaket, "")
+        Dim sPaket As String = Ausgewählt("opened.dazip")
 
         App.Ausführen(Sub()
-                          App.Form.GgggToolStripMenuItem.PerformClick()
-                          App.Form.ListView3.Items.Cast(Of ListViewItem)().Single(Function(i) i.Tag = sPaket).Selected = True
                           App.Form.OpenFolderToolStripMenuItem1.PerformClick()
                           App.Form.WithToolStripMenuItem.PerformClick()
                       End Sub)

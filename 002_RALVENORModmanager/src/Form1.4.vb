@@ -392,18 +392,13 @@ Partial Friend Class Form1
         End If
     End Sub
 
-    Private Sub OpenFolderToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFolderToolStripMenuItem1.Click
+    Private Sub OpenFolderToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFolderToolStripMenuItem1.Click, WithToolStripMenuItem.Click
         On Error Resume Next
         Dim itemindex As Integer = Me.ListView_GetItemIndex(Me.ListView3)
-        If itemindex > -1 Then
+        If itemindex = -1 Then
+        ElseIf sender Is OpenFolderToolStripMenuItem1 Then
             Shell("explorer /e,/select,""" & Me.ListView3.Items.Item(itemindex).Tag & """", AppWinStyle.NormalFocus)
-        End If
-    End Sub
-
-    Private Sub WithToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WithToolStripMenuItem.Click
-        On Error Resume Next
-        Dim itemindex As Integer = Me.ListView_GetItemIndex(Me.ListView3)
-        If itemindex > -1 Then
+        Else
             Call ShowFileOpenWithDlg(Me.ListView3.Items.Item(itemindex).Tag)
         End If
     End Sub

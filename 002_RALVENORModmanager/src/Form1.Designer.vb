@@ -447,7 +447,6 @@ Partial Class Form1
         '
         Me.ListBox1.ContextMenuStrip = Me.CMS_override_creator
         Me.ListBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ListBox1.HorizontalScrollbar = True
         Me.ListBox1.Name = "ListBox1"
         '
         'CMS_override_creator
@@ -702,6 +701,7 @@ Partial Class Form1
         Me.PropertyGridEx1.PropertySort = System.Windows.Forms.PropertySort.Categorized
         Me.PropertyGridEx1.ShowCustomProperties = True
         Me.PropertyGridEx1.ToolbarVisible = False
+        Me.PropertyGridEx1.ToolStrip.Visible = False
         '
         'StatusStrip1
         '
