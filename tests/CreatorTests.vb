@@ -35,7 +35,8 @@ Public Class CreatorTests
         Assert.Equal({"Created", "Heavier armour", "1.1", "Tester", "2"}, App.Lesen(Function() {App.Form.Label8.Text, App.Form.TextBox1.Text, App.Form.Label9.Text, App.Form.Label12.Text, App.Form.ListBox1.Items.Count.ToString()}))
         Assert.False(Directory.Exists(Path.Combine(Environment.GetEnvironmentVariable("TEMP"), "DAMM_override_folder")))
 
-        App.Ausführen(Sub() App.Form.override_install(sPaket), ModmanagerFixture.Klick(DialogResult.OK))
+        ' Installed by dragging its row from the package list onto the installed overrides.
+        App.Ausführen(Sub() App.Ablegen(App.Form.ListView4, New DataObject(App.Form.ListView3.SelectedItems(0))), ModmanagerFixture.Klick(DialogResult.Yes), ModmanagerFixture.Klick(DialogResult.OK))
 
         Assert.Equal("helmet", File.ReadAllText(ModmanagerFixture.DragonAge & "/packages/core/override/Created/helmet.tga"))
         Dim Installiert As New XmlDocument
