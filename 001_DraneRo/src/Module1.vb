@@ -28,6 +28,8 @@ Module Module1
 
         Catch ex As TimeoutException
             WriteLine(ex.Message)
+        Catch ex As InvalidOperationException
+            WriteLine(ex.Message)
         End Try
 
     End Sub
