@@ -107,7 +107,7 @@ Public Class OverrideTests
         Installieren("configurable", "tex.dds", "tex_red.dds")
         File.WriteAllText(Installiert & "configurable/OverrideConfig.xml",
             "<OverrideConfig><Section Name=""Colors""><Key_0 Name=""Texture"" DefaultValue=""Plain"" OriginalFile=""tex.dds"">" &
-            "<Value_0 Value=""Plain"" OptionsFile=""tex.dds""/><Value_1 Value=""Red"" OptionsFile=""tex_red.dds""/><Description>Colour</Description></Key_0></Section></OverrideConfig>")
+            "<Description>Colour</Description><Value_0 Value=""Plain"" OptionsFile=""tex.dds""/><Value_1 Value=""Red"" OptionsFile=""tex_red.dds""/></Key_0></Section></OverrideConfig>")
 
         App.Ausführen(Sub()
                           Zeile("configurable").Selected = True

@@ -92,6 +92,8 @@ Public Class Mod_settings
                 ' Keys must be named Key_0, Key_1 and so on, in document order. Because i only
                 ' advances on a match, Key_0 followed by Key_2 loads only Key_0.
                 If Anode.Name = "Key_" & i Then
+                    ' Reset for each key, so a key without a Description shows none.
+                    sDescription = ""
 
                     For Each d In Anode
                         Dim dnode As Xml.XmlNode

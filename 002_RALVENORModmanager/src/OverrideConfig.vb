@@ -57,14 +57,14 @@ Public Class OverrideConfig
                     ' named Key_0, Key_1 and so on in order. After a gap, no later key in that
                     ' section matches.
                     If KeyNode.Name = "Key_" & SectionCount Then
+                        ' Reset for each key, so a key without a Description shows none.
+                        sDescription = ""
                         sValue = KeyNode.Attributes.GetNamedItem("Name").Value
                         sDefaultValue = KeyNode.Attributes.GetNamedItem("DefaultValue").Value
 
                         For Each ValueNode As XmlNode In KeyNode
 
                             If ValueNode.Name = "Description" Then
-                                ' Not reset between keys, so a key without a Description shows the
-                                ' previous key's text.
                                 sDescription = ValueNode.InnerText
                             End If
 
@@ -155,7 +155,8 @@ Public Class OverrideConfig
                     For Each KeyNode As XmlNode In SectionNode
                         If KeyNode.Attributes.GetNamedItem("Name").Value = KeyName Then
                             For Each ValueNode As XmlNode In KeyNode
-                                If ValueNode.Attributes.GetNamedItem("Value").Value = sValue Then
+                                ' Only the Value_ entries carry a Value; a Description may sit among them.
+                                If ValueNode.Name.StartsWith("Value_") AndAlso ValueNode.Attributes.GetNamedItem("Value").Value = sValue Then
                                     sOptionsFile = ValueNode.Attributes.GetNamedItem("OptionsFile").Value
                                     Return sOptionsFile
                                 End If
