@@ -50,6 +50,23 @@ Public Class OverrideTests
     End Sub
 
     <Fact>
+    Public Sub UninstallWithoutTitle_DeletesOnlyTheListedFiles()
+        Installieren("kept", "kept.gff")
+        Dim sPaket As String = ModmanagerFixture.Paket(ModmanagerFixture.Override & "/untitled.override",
+            "<OverrideList><OverrideItem Name=""untitled""><Title></Title><Version>1.0</Version><FileList><File_0>untitled.gff</File_0></FileList></OverrideItem></OverrideList>",
+            "BioWare/Dragon Age/packages/core/override/untitled.gff")
+        App.Ausführen(Sub() App.Form.override_install(sPaket), ModmanagerFixture.Klick(DialogResult.OK))
+
+        App.Ausführen(Sub()
+                          Zeile("").Selected = True
+                          App.Form.UninstallToolStripMenuItem1.PerformClick()
+                      End Sub, ModmanagerFixture.Klick(DialogResult.Yes))
+
+        Assert.False(File.Exists(Installiert & "untitled.gff"))
+        Assert.True(File.Exists(Installiert & "kept/kept.gff"))
+    End Sub
+
+    <Fact>
     Public Sub DropOfAnotherFile_SaysItIsNoOverride()
         Dim Daten As New DataObject(DataFormats.FileDrop, New String() {"/tmp/readme.txt"})
 

@@ -281,13 +281,16 @@ Partial Friend Class Form1
 
                         Dim symblinkdir1 As New DirectoryInfo(myDragonAge & "\modules\Single Player\override\" & modname)
                         Dim symblinkdir2 As New DirectoryInfo(myDragonAge & "\packages\core\override\" & modname)
-                        If symblinkdir1.Exists Or symblinkdir2.Exists Then
+                        ' Only a folder inside an override folder is the override's own.
+                        Dim bOrdner1 As Boolean = symblinkdir1.Exists AndAlso IsInsideFolder(myDragonAge & "\modules\Single Player\override", symblinkdir1.FullName)
+                        Dim bOrdner2 As Boolean = symblinkdir2.Exists AndAlso IsInsideFolder(myDragonAge & "\packages\core\override", symblinkdir2.FullName)
+                        If bOrdner1 Or bOrdner2 Then
 
 
-                            If symblinkdir1.Exists Then
+                            If bOrdner1 Then
                                 Directory.Delete(symblinkdir1.FullName, True)
                             End If
-                            If symblinkdir2.Exists Then
+                            If bOrdner2 Then
                                 Directory.Delete(symblinkdir2.FullName, True)
                             End If
                         Else
@@ -298,10 +301,10 @@ Partial Friend Class Form1
                                 If fildnode.Name = "FileList" Then
                                     For Each fileNode As XmlNode In fildnode
                                         If fileNode.Name = "File_" & Count Then
-                                            If System.IO.File.Exists(override_folder_pfad & fileNode.InnerText) Then
+                                            If IsInsideFolder(override_folder_pfad, override_folder_pfad & fileNode.InnerText) AndAlso System.IO.File.Exists(override_folder_pfad & fileNode.InnerText) Then
                                                 System.IO.File.Delete(override_folder_pfad & fileNode.InnerText)
                                             End If
-                                            If System.IO.File.Exists(override_folder_pfad_core & fileNode.InnerText) Then
+                                            If IsInsideFolder(override_folder_pfad_core, override_folder_pfad_core & fileNode.InnerText) AndAlso System.IO.File.Exists(override_folder_pfad_core & fileNode.InnerText) Then
                                                 System.IO.File.Delete(override_folder_pfad_core & fileNode.InnerText)
                                             End If
                                         End If
