@@ -8,13 +8,14 @@ Public Class AddInTests
     End Sub
 
     ''' <summary>
-    ''' A .dazip in the package folder whose add-in has the given UID, with a DA_ini_config.xml.
+    ''' A .dazip in the package folder (sUID.dazip, or sDatei) whose add-in has the given UID and
+    ''' Version, with a DA_ini_config.xml; sNachher follows the AddInsList in the manifest.
     ''' </summary>
-    Private Shared Function Dazip(ByVal sUID As String) As String
-        Return ModmanagerFixture.Paket(ModmanagerFixture.DAzip & "/" & sUID & ".dazip",
+    Private Shared Function Dazip(ByVal sUID As String, Optional ByVal sVersion As String = "1.2", Optional ByVal sDatei As String = Nothing, Optional ByVal sNachher As String = "") As String
+        Return ModmanagerFixture.Paket(ModmanagerFixture.DAzip & "/" & If(sDatei, sUID & ".dazip"),
             "<Manifest Type=""AddIn""><AddInsList><AddInItem UID=""" & sUID & """ Name=""" & sUID & """ Enabled=""1"">" &
             "<Title DefaultText=""Title " & sUID & """/><Description DefaultText=""About " & sUID & """/><URL DefaultText=""http://localhost/" & sUID & """/>" &
-            "<ReleaseDate>2026-12-01</ReleaseDate><Version>1.2</Version><GameVersion>1.04</GameVersion><Publisher DefaultText=""Tester""/></AddInItem></AddInsList></Manifest>",
+            "<ReleaseDate>2026-12-01</ReleaseDate><Version>" & sVersion & "</Version><GameVersion>1.04</GameVersion><Publisher DefaultText=""Tester""/></AddInItem></AddInsList>" & sNachher & "</Manifest>",
             "Contents/AddIns/" & sUID & "/DA_ini_config.xml",
             "Contents/packages/core/data/" & sUID & "_package.erf")
     End Function
@@ -47,6 +48,33 @@ Public Class AddInTests
         App.Ausführen(Sub() App.Form.dazip_install(sPaket))
 
         Assert.Equal({"DAzip is already installed."}, App.Ausführen(Sub() App.Form.dazip_install(sPaket), ModmanagerFixture.Klick(DialogResult.OK)))
+    End Sub
+
+    <Fact>
+    Public Sub InstallThatFails_SaysSoAndLeavesAddInsXml()
+        Dim sPaket As String = Dazip("broken", sNachher:="<!-- end of manifest -->")
+
+        Dim Meldungen As List(Of String) = App.Ausführen(Sub() App.Form.dazip_install(sPaket), ModmanagerFixture.Klick(DialogResult.OK))
+
+        Assert.StartsWith("An error occurred while installing broken.dazip", Meldungen.Single())
+        Assert.DoesNotContain("broken", File.ReadAllText(ModmanagerFixture.Settings & "/AddIns.xml"))
+    End Sub
+
+    <Fact>
+    Public Sub Filters_CompareVersionsPartByPart()
+        App.Ausführen(Sub() App.Form.dazip_install(Dazip("versioned")))
+        Dazip("versioned", "1.10", "versioned-1.10.dazip")
+        Dazip("versioned", "1.1", "versioned-1.1.dazip")
+        Dim Filter As Func(Of String, List(Of String)) =
+            Function(sFilter)
+                App.Form.ToolStripComboBox1.SelectedItem = sFilter
+                Return App.Form.ListView3.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).Where(Function(s) s.StartsWith("versioned")).ToList()
+            End Function
+
+        Dim Listen As List(Of String)() = App.Lesen(Function() {Filter("show dazip's newer versions"), Filter("show dazip's older versions"), Filter("show all")})
+
+        Assert.Equal({"versioned-1.10.dazip"}, Listen(0))
+        Assert.Equal({"versioned-1.1.dazip"}, Listen(1))
     End Sub
 
     <Fact>

@@ -411,6 +411,8 @@ Partial Class Form1
                 xml1.Save(xmlDatei)
 
                 Directory.Delete(myTemp & "\DAMM_unzip_folder", True)
+                ' Resume Next has passed over any failed step above: tell the user.
+                If Err.Number <> 0 Then MsgBox("An error occurred while installing " & Path.GetFileName(sfullPath) & Environment.NewLine & Err.Description, MsgBoxStyle.Critical)
                 Call AddinXML_einlesen()
                 Call LV_SelectFocus(ListView2, ListView2.Items.Count, True)
             Else

@@ -160,6 +160,8 @@ Partial Friend Class Form1
             xmldokument_ziel.Save(DokZiel)
 
             Directory.Delete(myTemp & "\DAMM_unzip_folder", True)
+            ' Resume Next has passed over any failed step above: tell the user.
+            If Err.Number <> 0 Then MsgBox("An error occurred while installing " & Path.GetFileName(sfullPath) & Environment.NewLine & Err.Description, MsgBoxStyle.Critical)
             Call overrideXML_einlesen()
             'compatibilitycheck
             If Options.automatic_compatibility_check = "Yes" Then
@@ -674,7 +676,7 @@ Partial Friend Class Form1
 
             If sansModName = sModName Then
 
-                If sModVersion > sansModVersion Then
+                If Version_vergleichen(sModVersion, sansModVersion) > 0 Then
                     bGefunden = True
                 Else
                     bGefunden = False
@@ -688,7 +690,7 @@ Partial Friend Class Form1
         ElseIf sVersionscheck = 2 Then
 
             If sansModName = sModName Then
-                If sModVersion < sansModVersion Then
+                If Version_vergleichen(sModVersion, sansModVersion) < 0 Then
                     bGefunden = True
                 Else
                     bGefunden = False
@@ -720,13 +722,26 @@ Partial Friend Class Form1
                 If ansItem.Attributes.GetNamedItem("Name").Value = sModName Then
                     Dim sansModVersion As String = ansItem.Item("Version").InnerText
                     'Nur Namensprüfung, oder in EINER höheren (1) oder tieferen (2) Version?
-                    Return sVersionscheck = 0 OrElse (sVersionscheck = 1 AndAlso sModVersion > sansModVersion) OrElse (sVersionscheck = 2 AndAlso sModVersion < sansModVersion)
+                    Return sVersionscheck = 0 OrElse (sVersionscheck = 1 AndAlso Version_vergleichen(sModVersion, sansModVersion) > 0) OrElse (sVersionscheck = 2 AndAlso Version_vergleichen(sModVersion, sansModVersion) < 0)
                 End If
             Next
         Catch ex As Exception
             ' Ein unlesbares Paket gilt als nicht installiert.
         End Try
         Return False
+    End Function
+
+    ''' <summary>
+    ''' Compares two versions part by part, so that 1.10 is newer than 1.9: greater than 0 when
+    ''' sVersion is newer than sVergleich, less than 0 when older. Versions that are not numbers
+    ''' compare as text.
+    ''' </summary>
+    Private Function Version_vergleichen(ByVal sVersion As String, ByVal sVergleich As String) As Integer
+        Dim vVersion As Version = Nothing, vVergleich As Version = Nothing
+        If Version.TryParse(sVersion, vVersion) AndAlso Version.TryParse(sVergleich, vVergleich) Then
+            Return vVersion.CompareTo(vVergleich)
+        End If
+        Return String.CompareOrdinal(sVersion, sVergleich)
     End Function
 
     ''' <summary>
