@@ -30,7 +30,7 @@ Partial Class Form1
         Me.ListView3 = New System.Windows.Forms.ListView()
         Me.CMS_dazip_folder = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.OpenFolderToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.WithToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OpenWithToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.InstallToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripSeparator()
         Me.RemoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -92,7 +92,7 @@ Partial Class Form1
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.ToolStrip4 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripLabel2 = New System.Windows.Forms.ToolStripLabel()
-        Me.ToolStripTextBox1 = New System.Windows.Forms.ToolStripLabel()
+        Me.ToolStripLabel3 = New System.Windows.Forms.ToolStripLabel()
         Me.TabPage3 = New System.Windows.Forms.TabPage()
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
         Me.SplitContainer3 = New System.Windows.Forms.SplitContainer()
@@ -129,7 +129,7 @@ Partial Class Form1
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSplitButton1 = New System.Windows.Forms.ToolStripSplitButton()
-        Me.GgggToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RefreshToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel2 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel3 = New System.Windows.Forms.ToolStripStatusLabel()
@@ -280,7 +280,7 @@ Partial Class Form1
         '
         'CMS_dazip_folder
         '
-        Me.CMS_dazip_folder.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenFolderToolStripMenuItem1, Me.WithToolStripMenuItem, Me.InstallToolStripMenuItem, Me.ToolStripMenuItem4, Me.RemoToolStripMenuItem})
+        Me.CMS_dazip_folder.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenFolderToolStripMenuItem1, Me.OpenWithToolStripMenuItem1, Me.InstallToolStripMenuItem, Me.ToolStripMenuItem4, Me.RemoToolStripMenuItem})
         Me.CMS_dazip_folder.Name = "CMS_dazip_folder"
         '
         'OpenFolderToolStripMenuItem1
@@ -288,10 +288,10 @@ Partial Class Form1
         Me.OpenFolderToolStripMenuItem1.Name = "OpenFolderToolStripMenuItem1"
         Me.OpenFolderToolStripMenuItem1.Text = "Open folder"
         '
-        'WithToolStripMenuItem
+        'OpenWithToolStripMenuItem1
         '
-        Me.WithToolStripMenuItem.Name = "WithToolStripMenuItem"
-        Me.WithToolStripMenuItem.Text = "Open with..."
+        Me.OpenWithToolStripMenuItem1.Name = "OpenWithToolStripMenuItem1"
+        Me.OpenWithToolStripMenuItem1.Text = "Open with..."
         '
         'InstallToolStripMenuItem
         '
@@ -554,11 +554,11 @@ Partial Class Form1
         '
         'ToolStrip4
         '
-        Me.ToolStrip4.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel2, Me.ToolStripTextBox1})
+        Me.ToolStrip4.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel2, Me.ToolStripLabel3})
         Me.ToolStrip4.Name = "ToolStrip4"
         Me.ToolStripLabel2.Name = "ToolStripLabel2"
         Me.ToolStripLabel2.Text = "Files in:"
-        Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
+        Me.ToolStripLabel3.Name = "ToolStripLabel3"
         '
         'TabPage3
         '
@@ -723,13 +723,13 @@ Partial Class Form1
         '
         'ToolStripSplitButton1
         '
-        Me.ToolStripSplitButton1.DefaultItem = Me.GgggToolStripMenuItem
+        Me.ToolStripSplitButton1.DefaultItem = Me.RefreshToolStripMenuItem
         Me.ToolStripSplitButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
-        Me.ToolStripSplitButton1.DropDownItems.Add(Me.GgggToolStripMenuItem)
+        Me.ToolStripSplitButton1.DropDownItems.Add(Me.RefreshToolStripMenuItem)
         Me.ToolStripSplitButton1.Name = "ToolStripSplitButton1"
         Me.ToolStripSplitButton1.Text = "Lists"
-        Me.GgggToolStripMenuItem.Name = "GgggToolStripMenuItem"
-        Me.GgggToolStripMenuItem.Text = "Refresh lists"
+        Me.RefreshToolStripMenuItem.Name = "RefreshToolStripMenuItem"
+        Me.RefreshToolStripMenuItem.Text = "Refresh lists"
         '
         'ToolStripStatusLabel1 to ToolStripStatusLabel3: the service status goes in ToolStripStatusLabel3
         '
@@ -821,5 +821,5 @@ Partial Class Form1
     Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ServiceController1 As System.ServiceProcess.ServiceController
-    Friend WithEvents WithToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenWithToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -397,7 +397,7 @@ Partial Friend Class Form1
         End If
     End Sub
 
-    Private Sub OpenFolderToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFolderToolStripMenuItem1.Click, WithToolStripMenuItem.Click
+    Private Sub OpenFolderToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFolderToolStripMenuItem1.Click, OpenWithToolStripMenuItem1.Click
         On Error Resume Next
         Dim itemindex As Integer = Me.ListView_GetItemIndex(Me.ListView3)
         If itemindex = -1 Then
@@ -420,7 +420,7 @@ Partial Friend Class Form1
         End If
     End Sub
 
-    Private Sub GgggToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GgggToolStripMenuItem.Click
+    Private Sub RefreshToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshToolStripMenuItem.Click
         Call AddinXML_einlesen()
         Call overrideXML_einlesen()
         Call ToolStripComboBox1_SelectedIndexChanged(ToolStripComboBox1, EventArgs.Empty)
@@ -764,7 +764,7 @@ Partial Friend Class Form1
 #Region "Folder browser"
 
     Private Sub ExpTree4_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles ExpTree4.NodeMouseClick
-        ToolStripTextBox1.Text = e.Node.FullPath
+        ToolStripLabel3.Text = e.Node.FullPath
         Call Dateien_auflisten(ListView5, e.Node.FullPath)
     End Sub
 
@@ -772,7 +772,7 @@ Partial Friend Class Form1
     ''' Copies dropped files into the folder shown; an existing file is replaced only after a Yes.
     ''' </summary>
     Private Sub ListView5_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView5.DragDrop
-        Dim sOrdner As String = ToolStripTextBox1.Text
+        Dim sOrdner As String = ToolStripLabel3.Text
         If sOrdner = "" Then Exit Sub
         For Each DD_Datei As String In e.Data.GetData(DataFormats.FileDrop)
             Dim sZiel As String = Path.Combine(sOrdner, Path.GetFileName(DD_Datei))

@@ -23,11 +23,11 @@ Public Class OverrideConfig
         ' silently, so the grid may be only partly filled.
         On Error Resume Next
 
-        Dim SectionCount As Integer = 0
         Dim KeyCount As Integer = 0
+        Dim ValueCount As Integer = 0
 
         Dim sDescription As String = ""
-        Dim sValue As String
+        Dim sKeyName As String
 
         Dim CustomChoicesList As New ArrayList
 
@@ -43,23 +43,22 @@ Public Class OverrideConfig
         PropertyGridEx1.Item.Clear()
 
         Dim KeyNode As XmlNode
-        Dim sNameValue As String
+        Dim sSectionName As String
         Dim sDefaultValue As String
 
         For Each RootNode As XmlNode In RootNodeList
 
             For Each SectionNode As XmlNode In RootNode
 
-                sNameValue = SectionNode.Attributes.GetNamedItem("Name").Value
+                sSectionName = SectionNode.Attributes.GetNamedItem("Name").Value
 
                 For Each KeyNode In SectionNode
-                    ' Despite its name, SectionCount counts keys within one section: keys must be
-                    ' named Key_0, Key_1 and so on in order. After a gap, no later key in that
-                    ' section matches.
-                    If KeyNode.Name = "Key_" & SectionCount Then
+                    ' Keys must be named Key_0, Key_1 and so on in order. After a gap, no later key
+                    ' in that section matches.
+                    If KeyNode.Name = "Key_" & KeyCount Then
                         ' Reset for each key, so a key without a Description shows none.
                         sDescription = ""
-                        sValue = KeyNode.Attributes.GetNamedItem("Name").Value
+                        sKeyName = KeyNode.Attributes.GetNamedItem("Name").Value
                         sDefaultValue = KeyNode.Attributes.GetNamedItem("DefaultValue").Value
 
                         For Each ValueNode As XmlNode In KeyNode
@@ -70,26 +69,26 @@ Public Class OverrideConfig
 
                             ' Choices must likewise be Value_0, Value_1 and so on in order;
                             ' Description may sit anywhere among them.
-                            If ValueNode.Name = "Value_" & KeyCount Then
+                            If ValueNode.Name = "Value_" & ValueCount Then
 
                                 Dim sValueV As String = ValueNode.Attributes.GetNamedItem("Value").Value
                                 CustomChoicesList.Add(sValueV)
 
-                                KeyCount += 1
+                                ValueCount += 1
                             End If
                         Next
-                        KeyCount = 0
+                        ValueCount = 0
                         ' Label is the key Name, value is DefaultValue, and category is the
                         ' section Name; the change handler looks these up again.
-                        PropertyGridEx1.Item.Add(sValue, sDefaultValue, False, sNameValue, sDescription, True)
+                        PropertyGridEx1.Item.Add(sKeyName, sDefaultValue, False, sSectionName, sDescription, True)
                         PropertyGridEx1.Item(PropertyGridEx1.Item.Count - 1).Choices = New PropertyGridEx.CustomChoices(CustomChoicesList, True)
                         ' The list is reused for the next key.
                         CustomChoicesList.Clear()
-                        SectionCount += 1
+                        KeyCount += 1
                     End If
                 Next
 
-                SectionCount = 0
+                KeyCount = 0
 
             Next
 

@@ -19,8 +19,8 @@ Module override_comp_check
             Dim myXmlNodeList As XmlNodeList = myXmlDocument.SelectNodes("/OverrideList/OverrideItem")
 
             Dim myXmlNode As XmlNode
-            Dim myXmlNodeList1 As XmlNode
-            Dim myXmlNodeList10 As XmlNode
+            Dim myXmlChildNode As XmlNode
+            Dim myXmlFileNode As XmlNode
             Dim i As Integer
             Dim j As Integer
 
@@ -34,19 +34,18 @@ Module override_comp_check
                 For Each myXmlNode In myXmlNodeList
                     If myXmlNode.Attributes.GetNamedItem("Name").Value = Form1.ListView4.Items(Index).Text Then
 
-                        For Each myXmlNodeList1 In myXmlNode
-                            If myXmlNodeList1.Name = "FileList" Then
+                        For Each myXmlChildNode In myXmlNode
+                            If myXmlChildNode.Name = "FileList" Then
 
-                                For Each myXmlNodeList10 In myXmlNodeList1
+                                For Each myXmlFileNode In myXmlChildNode
 
-                                    Dim myInstallPath = myDragonAge & "\packages\core\override"
-                                    Dim myOverride As String = myXmlNodeList10.InnerText
+                                    Dim myFileName As String = myXmlFileNode.InnerText
 
                                     ' The selected package's own entry is counted too, so a count
                                     ' above one means another package also lists this file.
-                                    If CheckCompatibility(Index, myOverride).Count > 1 Then
-                                        For j = 0 To CheckCompatibility(Index, myOverride).Count - 1
-                                            Dim myName As String = CheckCompatibility(Index, myOverride).Item(j)
+                                    If CheckCompatibility(Index, myFileName).Count > 1 Then
+                                        For j = 0 To CheckCompatibility(Index, myFileName).Count - 1
+                                            Dim myName As String = CheckCompatibility(Index, myFileName).Item(j)
                                             For k = 0 To Form1.ListView4.Items.Count - 1
                                                 If Form1.ListView4.Items(k).Text = myName Then
                                                     Form1.ListView4.Items(k).ImageIndex = 3
@@ -78,8 +77,8 @@ Module override_comp_check
     Private Function CheckCompatibility(ByVal index As Integer, ByVal FileName As String) As ArrayList
         On Error Resume Next
 
-        Dim myFieInfo As New System.IO.FileInfo(FileName)
-        Dim myXmlNodeList1 As XmlNode
+        Dim myFileInfo As New System.IO.FileInfo(FileName)
+        Dim myXmlChildNode As XmlNode
         Dim myXmlNode1 As XmlNode
 
         Dim myArray = New ArrayList
@@ -90,12 +89,12 @@ Module override_comp_check
         Dim myXmlNodeList As XmlNodeList = myXmlDocument.SelectNodes("/OverrideList/OverrideItem")
 
         For Each myXmlNode1 In myXmlNodeList
-            For Each myXmlNodeList1 In myXmlNode1
-                If myXmlNodeList1.Name = "FileList" Then
-                    For Each myXmlOverride In myXmlNodeList1
+            For Each myXmlChildNode In myXmlNode1
+                If myXmlChildNode.Name = "FileList" Then
+                    For Each myXmlOverride In myXmlChildNode
                         If myXmlOverride.InnerText <> "OverrideConfig.xml" Then
                             If myXmlOverride.InnerText <> "Thumbs.db" Then
-                                If myFieInfo.Extension <> ".txt" Then
+                                If myFileInfo.Extension <> ".txt" Then
                                     If myXmlOverride.InnerText = FileName Then
                                         myArray.Add(myXmlNode1.Attributes.GetNamedItem("Name").Value)
                                     End If

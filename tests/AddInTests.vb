@@ -29,7 +29,7 @@ Public Class AddInTests
         Dim sPaket As String = Dazip("menuinstall")
         Dim Meldungen As List(Of String) = App.Ausführen(
             Sub()
-                App.Form.GgggToolStripMenuItem.PerformClick()
+                App.Form.RefreshToolStripMenuItem.PerformClick()
                 App.Form.ListView3.Items.Cast(Of ListViewItem)().Single(Function(i) i.Tag = sPaket).Selected = True
                 App.Form.InstallToolStripMenuItem.PerformClick()
             End Sub, ModmanagerFixture.Klick(DialogResult.Yes))
@@ -81,7 +81,7 @@ Public Class AddInTests
     Public Sub SelectedPackage_ShowsItsManifest()
         Dim sPaket As String = Dazip("shown")
         App.Ausführen(Sub()
-                          App.Form.GgggToolStripMenuItem.PerformClick()
+                          App.Form.RefreshToolStripMenuItem.PerformClick()
                           App.Form.ListView3.Items.Cast(Of ListViewItem)().Single(Function(i) i.Tag = sPaket).Selected = True
                       End Sub)
 
@@ -143,7 +143,7 @@ Public Class AddInTests
         Dim sVorher As String = File.ReadAllText(sAddIns)
         File.WriteAllText(sAddIns, sVorher.Replace("</AddInsList>", "<AddInItem UID=""whole"" Name=""whole"" Enabled=""1""><Title DefaultText=""Whole""/></AddInItem><AddInItem UID=""torn"" Enabled=""1""><Title DefaultText=""Torn"""))
 
-        Dim Meldungen As List(Of String) = App.Ausführen(Sub() App.Form.GgggToolStripMenuItem.PerformClick(), ModmanagerFixture.Klick(DialogResult.Yes))
+        Dim Meldungen As List(Of String) = App.Ausführen(Sub() App.Form.RefreshToolStripMenuItem.PerformClick(), ModmanagerFixture.Klick(DialogResult.Yes))
 
         Assert.EndsWith("they want the file repair?", Meldungen.Single())
         Dim Repariert As New XmlDocument

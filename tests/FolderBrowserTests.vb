@@ -22,7 +22,7 @@ Public Class FolderBrowserTests
                                               Wurzel.Expand()
                                               Dim e As New TreeNodeMouseClickEventArgs(Wurzel.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "browsed"), MouseButtons.Left, 1, 0, 0)
                                               GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(App.Form.ExpTree4, {e})
-                                              Return App.Form.ToolStripTextBox1.Text & ":" & String.Join(",", App.Form.ListView5.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                                              Return App.Form.ToolStripLabel3.Text & ":" & String.Join(",", App.Form.ListView5.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                                           End Function)
         Assert.Equal(Path.GetFullPath(sOrdner) & ":kept.txt", Gezeigt)
 

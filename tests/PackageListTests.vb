@@ -36,7 +36,7 @@ Public Class PackageListTests
         Dim sPaket As String = ModmanagerFixture.DAzip & "/" & sName
         File.WriteAllText(sPaket, "")
         App.Ausführen(Sub()
-                          App.Form.GgggToolStripMenuItem.PerformClick()
+                          App.Form.RefreshToolStripMenuItem.PerformClick()
                           App.Form.ListView3.Items.Cast(Of ListViewItem)().Single(Function(i) i.Tag = sPaket).Selected = True
                       End Sub)
         Return sPaket
@@ -58,7 +58,7 @@ Public Class PackageListTests
 
         App.Ausführen(Sub()
                           App.Form.OpenFolderToolStripMenuItem1.PerformClick()
-                          App.Form.WithToolStripMenuItem.PerformClick()
+                          App.Form.OpenWithToolStripMenuItem1.PerformClick()
                       End Sub)
 
         ModmanagerFixture.Erwarten("explorer /e,/select," & sPaket)
