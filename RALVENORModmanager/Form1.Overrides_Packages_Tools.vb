@@ -64,48 +64,40 @@ Partial Friend Class Form1
 
     Private Sub overridexml_auslesen(ByVal lv_item_Index As Integer)
         On Error Resume Next
-        Dim Covers As String
-        Dim vItem_Index As Integer = lv_item_Index
-        Covers = mySettings & "\DAModmanager_Override.xml"
+        Dim DokumentOverride As String
+        DokumentOverride = mySettings & "\DAModmanager_Override.xml"
         Dim childNode As XmlNode
         Dim doc As New XmlDocument
-        doc.Load(Covers)
+        doc.Load(DokumentOverride)
 
         Dim configNodes As XmlNodeList = doc.SelectNodes("/OverrideList/OverrideItem")
 
 
         Dim node As XmlNode
-        If vItem_Index > -1 Then
+        If lv_item_Index > -1 Then
             For Each node In configNodes
                 For Each childNode In node
-                    If node.Attributes.GetNamedItem("Name").Value = ListView4.Items.Item(vItem_Index).Text Then
+                    If node.Attributes.GetNamedItem("Name").Value = ListView4.Items.Item(lv_item_Index).Text Then
                         If childNode.Name = "Title" Then
-                            Dim xlweTit As String = childNode.InnerText
-                            Me.Label8.Text = xlweTit
+                            Me.Label8.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Description" Then
-                            Dim xlweDes As String = childNode.InnerText
-                            Me.TextBox1.Text = xlweDes
+                            Me.TextBox1.Text = childNode.InnerText
                         End If
                         If childNode.Name = "URL" Then
-                            Dim xlweURL As String = childNode.InnerText
-                            Me.LinkLabel1.Text = xlweURL
+                            Me.LinkLabel1.Text = childNode.InnerText
                         End If
                         If childNode.Name = "ReleaseDate" Then
-                            Dim xlweRel As String = childNode.InnerText
-                            Me.Label10.Text = xlweRel
+                            Me.Label10.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Version" Then
-                            Dim xlweVer As String = childNode.InnerText
-                            Me.Label9.Text = xlweVer
+                            Me.Label9.Text = childNode.InnerText
                         End If
                         If childNode.Name = "GameVersion" Then
-                            Dim xlweGam As String = childNode.InnerText
-                            Me.Label11.Text = xlweGam
+                            Me.Label11.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Publisher" Then
-                            Dim xlwePub As String = childNode.InnerText
-                            Me.Label12.Text = xlwePub
+                            Me.Label12.Text = childNode.InnerText
                         End If
                     End If
                 Next
@@ -165,8 +157,7 @@ Partial Friend Class Form1
             Call overrideXML_einlesen()
             'compatibilitycheck
             If Options.automatic_compatibility_check = "Yes" Then
-                Dim devide As Integer = ListView4.Items.Count - 1
-                override_comp_check.CheckForCompatibility(devide)
+                override_comp_check.CheckForCompatibility(ListView4.Items.Count - 1)
             End If
             Me.LV_SelectFocus(Me.ListView4, ListView4.Items.Count, True)
             Me.Cursor = Cursors.Default
@@ -532,41 +523,36 @@ Partial Friend Class Form1
                 Dim configNodes As XmlNodeList
                 Dim node As XmlNode
                 Dim childNode As XmlNode
-                Dim der_xml_text As String
                 Dim docOverride As New XmlDocument
-                der_xml_text = xml_aus_zip_Lesen(sfullPath)
-                docOverride.LoadXml(der_xml_text)
+                docOverride.LoadXml(xml_aus_zip_Lesen(sfullPath))
                 configNodes = docOverride.SelectNodes("/Manifest/AddInsList/AddInItem")
                 For Each node In configNodes
 
                     For Each childNode In node
                         If childNode.Name = "Title" Then
-                            Dim xlweTit As String = childNode.Attributes.GetNamedItem("DefaultText").Value
-                            Me.Label8.Text = xlweTit
+                            Dim sTitle As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.Label8.Text = sTitle
                         End If
                         If childNode.Name = "Description" Then
-                            Dim xlweDes As String = childNode.Attributes.GetNamedItem("DefaultText").Value
-                            Me.TextBox1.Text = xlweDes
+                            Dim sDescription As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.TextBox1.Text = sDescription
                         End If
                         If childNode.Name = "URL" Then
-                            Dim xlweURL As String = childNode.Attributes.GetNamedItem("DefaultText").Value
-                            Me.LinkLabel1.Text = xlweURL
+                            Dim sURL As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.LinkLabel1.Text = sURL
                         End If
                         If childNode.Name = "ReleaseDate" Then
-                            Dim xlweRel As String = childNode.InnerText
-                            Me.Label10.Text = xlweRel
+                            Me.Label10.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Version" Then
-                            Dim xlweVer As String = childNode.InnerText
-                            Me.Label9.Text = xlweVer
+                            Me.Label9.Text = childNode.InnerText
                         End If
                         If childNode.Name = "GameVersion" Then
-                            Dim xlweGam As String = childNode.InnerText
-                            Me.Label11.Text = xlweGam
+                            Me.Label11.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Publisher" Then
-                            Dim xlwePub As String = childNode.Attributes.GetNamedItem("DefaultText").Value
-                            Me.Label12.Text = xlwePub
+                            Dim sPublisher As String = childNode.Attributes.GetNamedItem("DefaultText").Value
+                            Me.Label12.Text = sPublisher
                         End If
                     Next
                 Next
@@ -575,41 +561,32 @@ Partial Friend Class Form1
                 Dim configNodes As XmlNodeList
                 Dim node As XmlNode
                 Dim childNode As XmlNode
-                Dim der_xml_text As String
                 Dim docOverride As New XmlDocument
-                der_xml_text = xml_aus_zip_Lesen(sfullPath)
-                docOverride.LoadXml(der_xml_text)
+                docOverride.LoadXml(xml_aus_zip_Lesen(sfullPath))
                 configNodes = docOverride.SelectNodes("/OverrideList/OverrideItem")
                 For Each node In configNodes
 
                     For Each childNode In node
                         If childNode.Name = "Title" Then
-                            Dim xlweTit As String = childNode.InnerText
-                            Me.Label8.Text = xlweTit
+                            Me.Label8.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Description" Then
-                            Dim xlweDes As String = childNode.InnerText
-                            Me.TextBox1.Text = xlweDes
+                            Me.TextBox1.Text = childNode.InnerText
                         End If
                         If childNode.Name = "URL" Then
-                            Dim xlweURL As String = childNode.InnerText
-                            Me.LinkLabel1.Text = xlweURL
+                            Me.LinkLabel1.Text = childNode.InnerText
                         End If
                         If childNode.Name = "ReleaseDate" Then
-                            Dim xlweRel As String = childNode.InnerText
-                            Me.Label10.Text = xlweRel
+                            Me.Label10.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Version" Then
-                            Dim xlweVer As String = childNode.InnerText
-                            Me.Label9.Text = xlweVer
+                            Me.Label9.Text = childNode.InnerText
                         End If
                         If childNode.Name = "GameVersion" Then
-                            Dim xlweGam As String = childNode.InnerText
-                            Me.Label11.Text = xlweGam
+                            Me.Label11.Text = childNode.InnerText
                         End If
                         If childNode.Name = "Publisher" Then
-                            Dim xlwePub As String = childNode.InnerText
-                            Me.Label12.Text = xlwePub
+                            Me.Label12.Text = childNode.InnerText
                         End If
                     Next
                 Next

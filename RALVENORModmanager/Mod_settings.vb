@@ -87,17 +87,14 @@ Public Class Mod_settings
             sSectionName = node.Attributes.GetNamedItem("Name").Value
 
 
-            For Each a In node
-                Anode = CType(a, Xml.XmlNode)
+            For Each Anode In node
                 ' Keys must be named Key_0, Key_1 and so on, in document order. Because i only
                 ' advances on a match, Key_0 followed by Key_2 loads only Key_0.
                 If Anode.Name = "Key_" & i Then
                     ' Reset for each key, so a key without a Description shows none.
                     sDescription = ""
 
-                    For Each d In Anode
-                        Dim dnode As Xml.XmlNode
-                        dnode = CType(d, Xml.XmlNode)
+                    For Each dnode As Xml.XmlNode In Anode
 
                         If dnode.Name = "Description" Then
                             sDescription = dnode.InnerText
@@ -153,8 +150,7 @@ Public Class Mod_settings
         For Each node In Nodes
             sSectionName = node.Attributes.GetNamedItem("Name").Value
 
-            For Each a In node
-                Anode = CType(a, Xml.XmlNode)
+            For Each Anode In node
                 If Anode.Name = "Key_" & i Then
 
                     ini.SetINIString(sDragonAge, sSectionName, Anode.Attributes.GetNamedItem("Name").Value, Anode.Attributes.GetNamedItem("DefaultValue").Value)

@@ -3,8 +3,6 @@ Module Screenshots
     Public _GrabOffs As SizeF
 
     Public Sub ExchangePicSource(ByVal path As String)
-        Dim name As String = IO.Path.GetFileName(path)
-
         Dim mBitmap As Bitmap
         Try
             mBitmap = New Bitmap(path)
@@ -19,8 +17,6 @@ Module Screenshots
     End Sub
 
     Public Sub ApplyZoom()
-        Dim reason As String = ""
-
         ' grafische Vorschau
         Dim z As Double = GetZoom()
         ' Keeps the last applied zoom across calls, so KeepMiddle gets the ratio to the new zoom.
@@ -37,11 +33,7 @@ Module Screenshots
 
             oldZoom = z
 
-        Else
-            reason = "Zu groß! "
         End If
-
-        reason &= SizeToString(sz)
     End Sub
 
 
@@ -73,10 +65,6 @@ Module Screenshots
 
     Public Function MouseLocation() As Point
         Return Form1.ScrollContainer.PointToClient(Control.MousePosition)
-    End Function
-
-    Public Function SizeToString(ByVal sz As Size) As String
-        Return sz.Width & " / " & sz.Height
     End Function
 
     Public Function Mult(ByVal sz As SizeF, ByVal zoomValue As Double) As SizeF
