@@ -6,13 +6,6 @@ Imports System.Xml
 Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Variable"
-
-
-    'Variable
-
-#End Region
-
 #Region "TsCombobox"
     Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
         'Filter nach Typ des Mods

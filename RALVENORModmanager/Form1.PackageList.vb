@@ -6,9 +6,6 @@ Imports ICSharpCode.SharpZipLib.Zip
 
 Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
-#Region "Windows Form Designer generated code "
-
-#End Region 
 
     ''' <summary>
     ''' sShow selects what is listed. 0 shows both folders unfiltered, 1 only packages and 2 only

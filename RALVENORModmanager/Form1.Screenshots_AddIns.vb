@@ -192,7 +192,6 @@ Partial Class Form1
         Dim Contents() As String
         Dim DD_Datei As String
         Dim itms As ListViewItem = e.Data.GetData("System.Windows.Forms.ListViewItem")
-        Dim ziel As System.Windows.Forms.ListView = sender
         Dim MsgBoxResult As MsgBoxResult
 
         Contents = e.Data.GetData(DataFormats.FileDrop)
