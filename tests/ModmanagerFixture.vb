@@ -81,7 +81,9 @@ Public Class ModmanagerFixture
         UI.SetApartmentState(ApartmentState.STA)
         UI.Start()
         Dim Ende As Date = Date.Now.AddSeconds(60)
-        While Form Is Nothing OrElse Not Form.IsHandleCreated OrElse Not Form.Visible
+        ' Form1_Load sets ExpTree4's folder last: Mono shows the form, and may run an Invoke, before
+        ' Load has ended.
+        While Form Is Nothing OrElse Not Form.IsHandleCreated OrElse Not Form.Visible OrElse Form.ExpTree4.RootFolder = ""
             Assert.True(Date.Now < Ende, "Form1 did not open")
             Thread.Sleep(100)
             Form = Application.OpenForms.OfType(Of RALVENOR_Modmanager.Form1)().FirstOrDefault()
